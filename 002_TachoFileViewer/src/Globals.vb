@@ -1,0 +1,5 @@
+Namespace TachoFileViewer
+Public Module Globals
+    Public ReadOnly DataLookup As New Lookup()
+End Module
+End Namespace

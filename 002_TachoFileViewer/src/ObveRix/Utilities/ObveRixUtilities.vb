@@ -1,0 +1,222 @@
+Imports Microsoft.WindowsAPICodePack.Dialogs
+
+#Region "ExceptionHelper"
+
+Namespace TachoFileViewer.ObveRix.Utilities
+
+	''' <summary>
+	''' Helper for showing exception boxes.
+	''' </summary>
+	Friend Module ExceptionHelper
+
+		''' <summary>
+		''' Displays an exception.
+		''' </summary>
+		''' <param name="ex">An instance <see cref="System.Exception" />.</param>
+		Public Function ShowException(ByVal ex As System.Exception) As DialogResult
+
+			' The wait cursor is turned off first so the pointer looks normal while the box is
+			' open.
+			Application.UseWaitCursor = False
+			Dim mb As New Valnenix.MessageBox.ExceptionMessageBox(ex)
+			Dim f As Form = Form.ActiveForm
+			' With no active form the box has no owner, so it gets the application title as its
+			' caption.
+			If (f Is Nothing) Then
+				mb.Caption = My.Application.Info.Title
+				Return mb.Show
+			Else
+				Return mb.Show(f)
+			End If
+
+		End Function
+
+		''' <summary>
+		''' Displays an exception as information.
+		''' </summary>
+		Public Sub ShowExceptionInfo(ByVal ex As System.Exception)
+
+			Dim mb As New Valnenix.MessageBox.ExceptionMessageBox(ex)
+			mb.Symbol = Valnenix.MessageBox.ExceptionMessageBoxSymbol.Information
+			Dim f As Form = Form.ActiveForm
+			If (f Is Nothing) Then
+				mb.Caption = My.Application.Info.Title
+				mb.Show()
+			Else
+				mb.Show(f)
+			End If
+
+		End Sub
+
+	End Module
+
+End Namespace
+
+#End Region
+
+#Region "FontHelper"
+
+Namespace TachoFileViewer.ObveRix.Utilities
+
+    ''' <summary>
+    ''' Contains some helper methods for controlling
+    ''' the font of the controls.
+    ''' </summary>
+    Friend Module FontHelper
+
+        ''' <summary>
+        ''' Sets the font of the control collection to a sys default font.
+        ''' </summary>
+        Public Sub UseStandardFont(ByVal cc As Control.ControlCollection)
+
+            Dim ff As FontFamily
+            If FontFamilyExists("Tahoma") Then
+                ff = New FontFamily("Tahoma")
+            ElseIf FontFamilyExists("Microsoft Sans Serif") Then
+                ff = New FontFamily("Microsoft Sans Serif")
+            Else
+                ff = FontFamily.GenericSansSerif
+            End If
+            ' This template font is disposed after the loop. Each control gets its own copy, which
+            ' keeps the control's own style, such as bold or italic.
+            Using f As New Font(ff, 8.25F, GraphicsUnit.Point)
+                For Each c As Control In cc
+                    c.Font = New Font(f, c.Font.Style)
+                    ' Recurses so controls nested in containers get the font too.
+                    UseStandardFont(c.Controls)
+                Next c
+            End Using
+
+        End Sub
+
+        ''' <summary>
+        ''' Sets the font of the control collection to a monospaced font.
+        ''' </summary>
+        Public Sub UseMonospacedFont(ByVal cc As Control.ControlCollection)
+
+            Dim ff As FontFamily
+            If FontFamilyExists("Andale Mono") Then
+                ff = New FontFamily("Andale Mono")
+            Else
+                ff = FontFamily.GenericMonospace
+            End If
+            ' Same pattern as UseStandardFont. Each copy keeps its control's style, and recursion
+            ' covers nested controls.
+            Using f As New Font(ff, 8.25F, GraphicsUnit.Point)
+                For Each c As Control In cc
+                    c.Font = New Font(f, c.Font.Style)
+                    UseMonospacedFont(c.Controls)
+                Next c
+            End Using
+
+        End Sub
+
+        ''' <summary>
+        ''' Checks if the font family exists.
+        ''' </summary>
+        Private Function FontFamilyExists(ByVal name As String) As Boolean
+
+            ' The FontFamily constructor throws when the family is not installed, and that is the
+            ' test.
+            Try
+                Dim ff As New FontFamily(name)
+                Return True
+            Catch
+                Return False
+            End Try
+
+        End Function
+
+    End Module
+
+End Namespace
+
+#End Region
+
+#Region "PointHelper"
+
+Namespace TachoFileViewer.ObveRix.Utilities
+
+    Friend Module PointHelper
+
+        Public Function Within(
+            ByVal p As Point,
+            ByVal r As Rectangle) As Boolean
+
+            ' Both edges count as inside. A point at r.Right (X + Width) or r.Bottom returns True,
+            ' unlike Rectangle.Contains.
+            Return (
+                r.Left <= p.X And p.X <= r.Right And
+                r.Top <= p.Y And p.Y <= r.Bottom)
+
+        End Function
+
+    End Module
+
+End Namespace
+
+#End Region
+
+#Region "Dialogs"
+
+Namespace TachoFileViewer.ObveRix.Utilities
+
+	''' <summary>
+	''' Collection of common dialogs. It uses the new <see cref="TaskDialog" />
+	''' when the operating system allows it.
+	''' </summary>
+	Friend Module Dialogs
+
+		''' <summary>
+		''' Collection of common dynamic dialogs with default buttons OK and Cancel.
+		''' </summary>
+		Public NotInheritable Class ContinueBox
+
+			Public Shared Function Show(
+				ByVal owner As IWin32Window,
+				ByVal instruction As String,
+				ByVal text As String,
+				ByVal caption As String
+				) As DialogResult
+
+				' Where TaskDialog is not supported, a MessageBox is shown instead, with the
+				' instruction and text joined on two lines.
+				If TaskDialog.IsPlatformSupported Then
+
+					Dim td As New TaskDialog
+					td.OwnerWindowHandle = owner.Handle
+					td.InstructionText = instruction
+					td.Text = text
+					td.Caption = caption
+					td.Cancelable = True
+					td.StandardButtons = TaskDialogStandardButtons.Ok Or TaskDialogStandardButtons.Cancel
+					td.Icon = TaskDialogStandardIcon.Warning
+					Dim td2 As TaskDialog = td
+					Dim result As TaskDialogResult = td2.Show
+
+					' Any result other than Ok maps to Cancel. This includes closing the dialog,
+					' which Cancelable allows.
+					If result <> TaskDialogResult.Ok Then
+						Return DialogResult.Cancel
+					Else
+						Return DialogResult.OK
+					End If
+
+				Else
+					Return MessageBox.Show(
+						owner,
+						instruction & vbNewLine & text,
+						caption,
+						MessageBoxButtons.OKCancel,
+						MessageBoxIcon.Exclamation)
+				End If
+
+			End Function
+
+		End Class
+
+	End Module
+
+End Namespace
+
+#End Region

@@ -1,0 +1,2 @@
+' Windows Forms under Mono takes one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>

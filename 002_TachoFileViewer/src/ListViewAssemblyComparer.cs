@@ -2,7 +2,7 @@ using System;
 using System.Collections;
 using System.Windows.Forms;
 
-using ObveRix.Utilities;
+using TachoFileViewer.ObveRix.Utilities;
 
 namespace TachoFileViewer
 {

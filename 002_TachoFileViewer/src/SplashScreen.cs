@@ -1,7 +1,7 @@
 using System;
 using System.Drawing;
 using System.Windows.Forms;
-using ProSys.Utilities;
+using TachoFileViewer.ObveRix.Utilities;
 
 namespace TachoFileViewer
 {
@@ -14,7 +14,7 @@ namespace TachoFileViewer
       Icon = Properties.Resources.App;
 
       //Setup the splash text
-      using (Font font = (Font)applicationTitle.Font.Clone())
+      Font font = (Font)applicationTitle.Font.Clone();
       {
         FontHelper.UseStandardFont(Controls);
         applicationTitle.Font = font;

@@ -34,13 +34,13 @@ namespace TachoFileViewer
 
   class ToolStripSwitchMenuItem : ToolStripMenuItem
   {
-    public ToolStripSwitchMenuItem(Viewer form)
+    public ToolStripSwitchMenuItem(ChildForm form)
     {
       // Only the file name is shown. The full path stays on the form.
       this.Text = Path.GetFileName(form.Filename);
       this.Form = form;
     }
 
-    public Viewer Form { get; private set; }
+    public ChildForm Form { get; private set; }
   }
 }

@@ -220,3 +220,26 @@ Namespace TachoFileViewer.ObveRix.Utilities
 End Namespace
 
 #End Region
+
+#Region "ApplicationInfo"
+
+Namespace TachoFileViewer.ObveRix.Utilities
+
+    ''' <summary>
+    ''' The program's assembly information, also when another program runs its classes.
+    ''' </summary>
+    Friend Module ApplicationInfo
+
+        Private ReadOnly Info As New ApplicationServices.AssemblyInfo(GetType(ApplicationInfo).Assembly)
+
+        Public ReadOnly Property AssemblyName As String = Info.AssemblyName
+        Public ReadOnly Property CompanyName As String = Info.CompanyName
+        Public ReadOnly Property Title As String = Info.Title
+        Public ReadOnly Property Version As Version = Info.Version
+        Public ReadOnly Property Copyright As String = Info.Copyright
+
+    End Module
+
+End Namespace
+
+#End Region

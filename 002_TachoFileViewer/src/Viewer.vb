@@ -79,6 +79,8 @@ Public Class Viewer
                 Return New TrackingLog(path)
             Case text.StartsWith("[T_Header]")
                 Return New TyresLog(path)
+            Case count >= 3 AndAlso head(0) = 0 AndAlso head(1) = 2 AndAlso head(2) = 0
+                Return New TachographCard(path)
         End Select
         Return Nothing
     End Function

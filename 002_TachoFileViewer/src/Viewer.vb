@@ -79,6 +79,8 @@ Public Class Viewer
                 Return New TrackingLog(path)
             Case text.StartsWith("[T_Header]")
                 Return New TyresLog(path)
+            Case count >= 1 AndAlso head(0) = &H76
+                Return New VehicleUnit(path)
         End Select
         Return Nothing
     End Function

@@ -81,6 +81,8 @@ Public Class Viewer
                 Return New TyresLog(path)
             Case count >= 3 AndAlso head(0) = 0 AndAlso head(1) = 2 AndAlso head(2) = 0
                 Return New TachographCard(path)
+            Case count >= 1 AndAlso head(0) = &H76
+                Return New VehicleUnit(path)
         End Select
         Return Nothing
     End Function

@@ -246,6 +246,9 @@ Public Class TachoChart
 				PrintPreviewDialog.Location = viewer.Location
 				PrintPreviewDialog.StartPosition = FormStartPosition.Manual
 				PrintPreviewDialog.ShowDialog()
+				' Mono's preview leaves its own print controller on the document, which would keep
+				' Print from reaching the printer; this brings back the default one.
+				PrintDocument.PrintController = New StandardPrintController
 
 			Case sender Is PrintToolStripMenuItem
 				'Show print dialog
@@ -282,12 +285,12 @@ Public Class TachoChart
                     Dim Rec As New Rectangle(0, 0, Width, Height)
                     gr.DrawImage(bitmapFront, Rec, 0, 0, 1499, 1499, GraphicsUnit.Pixel)
                 Else
-                    Dim Height As Integer = Convert.ToInt32(720 * zoom)
+                    Dim Height As Integer = Convert.ToInt32(460 * zoom)
                     Dim Width As Integer = Convert.ToInt32(1440 * zoom)
                     newBitMap = New Bitmap(Width, Height)
                     Dim gr As Graphics = Graphics.FromImage(newBitMap)
                     Dim Rec As New Rectangle(0, 0, Width, Height)
-                    gr.DrawImage(bitmapFront, Rec, 0, 0, 1440, 720, GraphicsUnit.Pixel)
+                    gr.DrawImage(bitmapFront, Rec, 0, 0, 1440, 460, GraphicsUnit.Pixel)
                 End If
 
                 Me.picTrace.Image = newBitMap

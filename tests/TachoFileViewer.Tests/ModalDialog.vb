@@ -41,6 +41,17 @@ Friend Module ModalDialog
     End Function
 
     ''' <summary>
+    ''' Answers a save dialog as a user does: types the path as the file name and clicks Save.
+    ''' </summary>
+    Public Function SaveTo(ByVal path As String) As Func(Of Form, Boolean)
+        Return Function(form)
+                   Controls(form).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.Text <> "").Text = path
+                   Controls(form).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>
     ''' The control and all the controls within it.
     ''' </summary>
     Public Function Controls(ByVal control As Control) As IEnumerable(Of Control)

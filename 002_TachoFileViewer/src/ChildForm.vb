@@ -37,9 +37,10 @@ Public Class ChildForm
         Dim parentForm = CType(Me.MdiParent, Viewer)
 
         '############# Only saving the state of the first "child window"
-        If parentForm.MdiChildren.Length = 1 Then
-            ' The closing form is still counted here, so Length = 1 means it is the last child
-            ' open. Only that window's state is saved and the Window menu disabled.
+        If Not parentForm.MdiChildren.Any(Function(f) f IsNot Me) Then
+            ' The closing form may still be counted here (Mono no longer counts it), so it is left
+            ' out: no other child means it is the last one open. Only that window's state is saved
+            ' and the Window menu disabled.
             My.Settings.ChildWindowState = Me.WindowState
             parentForm.mnuWindow.Enabled = False
         End If

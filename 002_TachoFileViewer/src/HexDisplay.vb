@@ -8,8 +8,9 @@ Public Class HexDisplay
         Dim parentForm = CType(Me.MdiParent, Viewer)
 
         '############# Disable the window menu when the last child window closes
-        If parentForm.MdiChildren.Length = 1 Then
-            ' This form is still counted here, so Length = 1 means it is the last child.
+        If Not parentForm.MdiChildren.Any(Function(f) f IsNot Me) Then
+            ' This form may still be counted here, so it is left out: no other child means it is
+            ' the last.
             parentForm.mnuWindow.Enabled = False
         End If
 

@@ -72,11 +72,11 @@ Public Class TachoChart
 	Protected Overrides Sub OnClosed(ByVal e As EventArgs)
 		MyBase.OnClosed(e)
 
-		' DirectCast throws unless this form is an MDI child of Viewer. MdiChildren still counts
-		' this form here, so 1 means the last child window is closing.
+		' DirectCast throws unless this form is an MDI child of Viewer. MdiChildren may still count
+		' this form here (Mono no longer does), so no other child means the last one is closing.
 		Dim viewer As Viewer = DirectCast(MdiParent, Viewer)
 
-		If viewer.MdiChildren.Length = 1 Then
+		If Not viewer.MdiChildren.Any(Function(f) f IsNot Me) Then
 			viewer.mnuWindow.Enabled = False                
 		End If
 

@@ -133,6 +133,26 @@ Public Class CardTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CodedCellShowsItsCodeAsTooltip()
+        Using viewer As New Viewer
+            viewer.Show()
+            viewer.OpenFile(DriverCardFile)
+            Dim form As TachographCard = viewer.MdiChildren(0)
+            Dim grid As DataGrid = form.TabControl.TabPages.Cast(Of TabPage).Single(Function(t) t.Text = "Identification").Controls.OfType(Of DataGrid).Single
+            form.TabControl.SelectedTab = grid.Parent
+            Dim moveTo = Sub(column As Integer)
+                             Dim cell As Rectangle = grid.GetCellBounds(0, column)
+                             GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New MouseEventArgs(MouseButtons.None, 0, cell.X + 5, cell.Y + 5, 0)})
+                         End Sub
+            moveTo(1)
+            Assert.True(form.ToolTip.Active)
+            Assert.Equal("0D", form.ToolTip.GetToolTip(grid))
+            moveTo(0)
+            Assert.False(form.ToolTip.Active)
+        End Using
+    End Sub
+
     Private Function TabTable(ByVal form As ChildForm, ByVal caption As String) As DataTable
         Dim grid As DataGrid = form.TabControl.TabPages.Cast(Of TabPage).Single(Function(t) t.Text = caption).Controls.OfType(Of DataGrid).Single
         Return DirectCast(grid.DataSource, DataSet).Tables(grid.DataMember)

@@ -31,7 +31,7 @@ namespace TachoFileViewer
             ObveRix.Utilities.FontHelper.UseStandardFont(this.Controls);
             // This is applied after the standard font, so it is the last font setting made on the
             // licence textbox.
-            this.textBoxLicence.Font = new System.Drawing.Font(System.Drawing.FontFamily.GenericMonospace, 8.25F);
+            ObveRix.Utilities.FontHelper.UseMonospacedFont(this.textBoxLicence);
         }
 
         #endregion Constructors

@@ -94,15 +94,9 @@ Namespace TachoFileViewer.ObveRix.Utilities
         ''' </summary>
         Public Sub UseMonospacedFont(ByVal cc As Control.ControlCollection)
 
-            Dim ff As FontFamily
-            If FontFamilyExists("Andale Mono") Then
-                ff = New FontFamily("Andale Mono")
-            Else
-                ff = FontFamily.GenericMonospace
-            End If
             ' Same pattern as UseStandardFont. Each copy keeps its control's style, and recursion
             ' covers nested controls.
-            Using f As New Font(ff, 8.25F, GraphicsUnit.Point)
+            Using f As New Font(MonospacedFamily(), 8.25F, GraphicsUnit.Point)
                 For Each c As Control In cc
                     c.Font = New Font(f, c.Font.Style)
                     UseMonospacedFont(c.Controls)
@@ -110,6 +104,26 @@ Namespace TachoFileViewer.ObveRix.Utilities
             End Using
 
         End Sub
+
+        ''' <summary>
+        ''' Sets the font of one control, and of the controls within it, to a monospaced font.
+        ''' </summary>
+        Public Sub UseMonospacedFont(ByVal c As Control)
+
+            c.Font = New Font(MonospacedFamily(), 8.25F, c.Font.Style, GraphicsUnit.Point)
+            UseMonospacedFont(c.Controls)
+
+        End Sub
+
+        Private Function MonospacedFamily() As FontFamily
+
+            If FontFamilyExists("Andale Mono") Then
+                Return New FontFamily("Andale Mono")
+            Else
+                Return FontFamily.GenericMonospace
+            End If
+
+        End Function
 
         ''' <summary>
         ''' Checks if the font family exists.

@@ -42,6 +42,10 @@ Partial Public Class ChildForm
         CType(Me.grdFileTable, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
+        'ToolTip
+        '
+        Me.ToolTip.ShowAlways = True
+        '
         'MenuStrip
         '
         Me.MenuStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem})

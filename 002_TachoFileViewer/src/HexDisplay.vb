@@ -24,5 +24,9 @@ Public Class HexDisplay
 
     End Sub
 
+    Private Sub menuClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuClose.Click
+        Me.Close()
+    End Sub
+
 End Class
 End Namespace

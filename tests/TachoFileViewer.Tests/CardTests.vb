@@ -123,9 +123,11 @@ Public Class CardTests
             doubleClick()
             Dim hex As HexDisplay = viewer.MdiChildren.OfType(Of HexDisplay).Single
             Assert.Equal("00 02", hex.txtHex.Text)
-            hex.Close()
-
             form.Close()
+            hex.menuClose.PerformClick()
+            Assert.Empty(viewer.MdiChildren)
+            Assert.False(viewer.mnuWindow.Enabled)
+
             viewer.OpenFile(DriverCardFile)
             form = viewer.MdiChildren(0)
             form.grdFileTable.CurrentRowIndex = 15
@@ -145,9 +147,16 @@ Public Class CardTests
                              Dim cell As Rectangle = grid.GetCellBounds(0, column)
                              GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New MouseEventArgs(MouseButtons.None, 0, cell.X + 5, cell.Y + 5, 0)})
                          End Sub
+            ' The tooltip pops up once the mouse rests in the grid, though the active form is the viewer, not the card's window.
+            Dim shown As String = Nothing
+            AddHandler form.ToolTip.Popup, Sub(s, e) shown = form.ToolTip.GetToolTip(e.AssociatedControl)
             moveTo(1)
-            Assert.True(form.ToolTip.Active)
-            Assert.Equal("0D", form.ToolTip.GetToolTip(grid))
+            GetType(Control).GetMethod("OnMouseEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {EventArgs.Empty})
+            Dim wait As Stopwatch = Stopwatch.StartNew
+            Do While shown Is Nothing AndAlso wait.ElapsedMilliseconds < 3000
+                Application.DoEvents()
+            Loop
+            Assert.Equal("0D", shown)
             moveTo(0)
             Assert.False(form.ToolTip.Active)
         End Using

@@ -34,7 +34,8 @@ Public Class CardTests
             Add(&H2, Zeros(25)).
             Add(&H5, Zeros(8)).
             Add(&H501, Cat({2, 0, 0, 1, 1}, Num(30, 2), Num(1, 2), {1, 1})).
-            Add(&H520, Cat({&HD}, Text("W123456789012345", 16), Name("KBA"), Time(Day1), Time(Day1), Time(Day1), Name("Garage"), Name("Road 1"), Name("Doe"), Name("Jane"), Text("de", 2))).
+            Add(&H520, Cat({&HD}, Text("W123456789012345", 16), Name("KBA Müller"), Time(Day1), Time(Day1), Time(Day1), Name("Warsztat Łódź", 36, 2),
+                           Name("Москва", 36, 80), Name("Müller", 36, 16), Name("Jürgen", 36, 0), Text("de", 2))).
             Add(&H509, Num(2, 2)).
             Add(&H50A, Cat(Num(1, 2), {0}, {3}, Text("VIN", 17), {&HD}, Name("AB123", 14), Num(8000, 2), Num(8000, 2), Num(25000, 2), Text("315/80 R22.5", 15), {90}, Zeros(6), Time(Day1), Time(Day1), Time(Day1), Text("P1", 16), Zeros(16))).
             Add(&H502, Cat({5}, Time(Day1), Time(Day1), {&HD}, Name("AB123", 14), {5}, Time(Day1), Time(Day1), {&HD}, Name("AB123", 14))).
@@ -83,7 +84,17 @@ Public Class CardTests
             Dim calibration As DataRow = Assert.Single(TabTable(form, "Calibration").Rows.Cast(Of DataRow))
             Assert.Equal({"03", "Installation: first calibration of the VU in the current vehicle"}, {calibration(0).Code, calibration(0).Text})
             Assert.Equal({"315/80 R22.5", "90", "P1"}, {calibration("tyreSize"), calibration("authorisedSpeed"), calibration("vuPartNumber")})
-            Assert.Equal("Garage", TabTable(form, "Identification").Rows(6)(1).Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Names in code pages 1, 2 and 80 (KOI8-R); 16 (not decoded here) and 0 (no part) read as ISO 8859-1.
+    ''' </summary>
+    <Fact>
+    Public Sub NamesAreReadInTheCodePageTheirFirstByteNames()
+        Using form As New TachographCard(WorkshopCardFile)
+            Dim identification As DataTable = TabTable(form, "Identification")
+            Assert.Equal({"KBA Müller", "Warsztat Łódź", "Москва", "Müller", "Jürgen"}, {2, 6, 7, 8, 9}.Select(Function(i) identification.Rows(i)(1).Text))
         End Using
     End Sub
 
@@ -211,10 +222,12 @@ Friend Module CardBytes
     End Function
 
     ''' <summary>
-    ''' A Name: a code page byte, then the text.
+    ''' A Name: a code page byte, then the text in ISO 8859-2 for code page 2, KOI8-R for 80, else in
+    ''' ISO 8859-1.
     ''' </summary>
-    Public Function Name(ByVal value As String, Optional ByVal length As Integer = 36) As Byte()
-        Return Cat({1}, Text(value, length - 1))
+    Public Function Name(ByVal value As String, Optional ByVal length As Integer = 36, Optional ByVal codePage As Byte = 1) As Byte()
+        Dim characterSet As String = If(codePage = 80, "koi8-r", If(codePage = 2, "iso-8859-2", "iso-8859-1"))
+        Return Cat({codePage}, System.Text.Encoding.GetEncoding(characterSet).GetBytes(value.PadRight(length - 1)))
     End Function
 
     Public Function Time(ByVal utc As String) As Byte()

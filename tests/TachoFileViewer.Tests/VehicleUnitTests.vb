@@ -19,6 +19,7 @@ Public Class VehicleUnitTests
             Assert.Equal("-- TEST MemberStateCertificate --", ds.Tables("File_Contents").Rows(0)("name"))
             Assert.Equal("WDB9634031L123456", ds.Tables("VU_VehicleIdentification").Rows(0)(1).Text)
             Assert.Equal("B-AB 123 (Germany)", ds.Tables("VU_VehicleIdentification").Rows(1)(1).Text)
+            Assert.Equal("Spedition Łódź", ds.Tables("VU_Company_Locks_Data").Rows(0)("companyName").Text)
             Assert.Equal("Recording equipment fault - Sensor fault", ds.Tables("VU_Fault_Data").Rows(0)("faultType").Text)
             Assert.StartsWith("60 61 62 ", ds.Tables("VU_Detailed_Speed_Data").Rows(0)("speedsPerSecond").Text)
             Assert.Equal({"2024-03-01 00:00:00 UTC", "2024-03-02 00:00:00 UTC"},
@@ -102,7 +103,7 @@ Public Class VehicleUnitTests
     ''' one. Without certificates the member state certificate is a test one ("TK").
     ''' </summary>
     Private Shared Function VUBlocks(ByVal key As RSAParameters?, Optional ByVal certificates As Byte() = Nothing) As List(Of Byte())
-        Dim card As Byte() = Cat({1, &HD}, Text("DF000012345678", 16)), name As Byte() = Cat({1}, Text("Spedition Muster", 35))
+        Dim card As Byte() = Cat({1, &HD}, Text("DF000012345678", 16)), name As Byte() = Cat({2}, System.Text.Encoding.GetEncoding("iso-8859-2").GetBytes("Spedition Łódź".PadRight(35)))
         Dim registration As Byte() = Cat({&HD, 1}, Text("B-AB 123", 13))
         Dim blocks As New List(Of Byte()) From {
             Block(1, Cat(Text("WDB9634031L123456", 17), registration, Time(3, 3), Time(1, 0), Time(3, 0), {1},

@@ -42,8 +42,8 @@ Namespace TachoFileViewer.ObveRix.Utilities
 #Region "Card record layouts"
 
         ' A layout lists a record's fields in Appendix 1's order as "name kind length", separated by
-        ' ",". Kinds: N number, T TimeReal, A text, M text after its code page byte, H hex digits,
-        ' D Datef (yyyymmdd in BCD), or the DataLookup table that describes a coded byte.
+        ' ",". Kinds: N number, T TimeReal, A text, M text in the code page its first byte names, H hex
+        ' digits, D Datef (yyyymmdd in BCD), or the DataLookup table that describes a coded byte.
         Private Const CardRegistration As String = "vehicleRegistrationNation Nation 1,vehicleRegistrationNumber M 14"
         Private Const CardIdentification As String = "cardIssuingMemberState Nation 1,cardNumber A 16,cardIssuingAuthorityName M 36,cardIssueDate T 4,cardValidityBegin T 4,cardExpiryDate T 4,"
         Private Const CardApplicationIdentification As String = "typeOfTachographCardId EquipmentType 1,cardStructureVersion H 2,noOfEventsPerType N 1,noOfFaultsPerType N 1,activityStructureLength N 2,noOfCardVehicleRecords N 2,noOfCardPlaceRecords N 1"
@@ -70,7 +70,7 @@ Namespace TachoFileViewer.ObveRix.Utilities
                     Case "N" : values.Add(ReadNumber(data, offset, length).ToString)
                     Case "T" : values.Add(ReadTimeReal(data, offset))
                     Case "A" : values.Add(ReadText(data, offset, length))
-                    Case "M" : values.Add(ReadText(data, offset + 1, length - 1))
+                    Case "M" : values.Add(ReadName(data, offset, length))
                     Case "H" : values.Add(BytesToHexString(SubByte(data, offset + 1, length)))
                     Case "D" : values.Add(BytesToHexString(SubByte(data, offset + 1, length)).Insert(6, "-").Insert(4, "-"))
                     Case "EquipmentType" : values.Add(CodeItem(field(1), data(offset).ToString("X")))

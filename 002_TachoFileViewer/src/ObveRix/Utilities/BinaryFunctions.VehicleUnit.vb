@@ -246,7 +246,7 @@ Namespace TachoFileViewer.ObveRix.Utilities
 
         ''' <summary>
         ''' Reads a field of the kind at offset and moves offset past it. Kinds: Time (TimeReal),
-        ''' NumberN and TextN (N bytes), Name (code page and 35 bytes), Card (FullCardNumber),
+        ''' NumberN and TextN (N bytes), Name (code page and 35 bytes in it), Card (FullCardNumber),
         ''' Registration (VehicleRegistrationIdentification), Serial (ExtendedSerialNumber), Control
         ''' (ControlType), Speeds (60 speeds), the ActivityChangeInfo parts Slot, Crew, CardStatus and
         ''' Activity (bits of the first byte, read in place) and Minutes, a byte whose values are
@@ -266,7 +266,7 @@ Namespace TachoFileViewer.ObveRix.Utilities
                     Return New TableItem(ReadText(data, o, offset - o))
                 Case kind = "Name"
                     offset += 36
-                    Return New TableItem(ReadText(data, o + 1, 35))
+                    Return New TableItem(ReadName(data, o, 36))
                 Case kind = "Card"
                     offset += 18
                     Dim number As String = ReadText(data, o + 2, 16)
@@ -275,7 +275,7 @@ Namespace TachoFileViewer.ObveRix.Utilities
                                          BytesToHexString(SubByte(data, o + 1, 2)))
                 Case kind = "Registration"
                     offset += 15
-                    Return New TableItem(ReadText(data, o + 2, 13) & " (" & DataLookup.GetDescription("Nation", data(o).ToString("X2")) & ")",
+                    Return New TableItem(ReadName(data, o + 1, 14) & " (" & DataLookup.GetDescription("Nation", data(o).ToString("X2")) & ")",
                                          data(o).ToString("X2"))
                 Case kind = "Serial"
                     offset += 8

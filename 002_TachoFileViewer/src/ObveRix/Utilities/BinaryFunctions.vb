@@ -62,10 +62,26 @@ Namespace TachoFileViewer.ObveRix.Utilities
         End Function
 
         ''' <summary>
-        ''' Reads length bytes of text at the 0-based offset, without trailing spaces and padding.
+        ''' Reads length bytes of text at the 0-based offset, without trailing spaces and padding, in
+        ''' the character set given, else in ISO 8859-1.
         ''' </summary>
-        Public Function ReadText(ByVal data As Byte(), ByVal offset As Integer, ByVal length As Integer) As String
-            Return Encoding.GetEncoding(28591).GetString(data, offset, length).TrimEnd(" "c, ChrW(0), ChrW(255))
+        Public Function ReadText(ByVal data As Byte(), ByVal offset As Integer, ByVal length As Integer, Optional ByVal characterSet As Encoding = Nothing) As String
+            Return If(characterSet, Encoding.GetEncoding(28591)).GetString(data, offset, length).TrimEnd(" "c, ChrW(0), ChrW(255))
+        End Function
+
+        ''' <summary>
+        ''' Reads a Name of length bytes at the 0-based offset: a code page byte, then the text in the
+        ''' part of ISO/IEC 8859 that it names (80 and 85 name KOI8-R and KOI8-U). A code page that
+        ''' names no such part, or one the runtime can't decode, reads as ISO 8859-1.
+        ''' </summary>
+        Public Function ReadName(ByVal data As Byte(), ByVal offset As Integer, ByVal length As Integer) As String
+            Dim characterSet As Encoding = Nothing
+            Try
+                characterSet = Encoding.GetEncoding(If(data(offset) = 80, "koi8-r", If(data(offset) = 85, "koi8-u", "iso-8859-" & data(offset))))
+            Catch ex As ArgumentException
+            Catch ex As NotSupportedException
+            End Try
+            Return ReadText(data, offset + 1, length - 1, characterSet)
         End Function
 
         ''' <summary>

@@ -103,7 +103,7 @@ Public Class VehicleUnitTests
     ''' one. Without certificates the member state certificate is a test one ("TK").
     ''' </summary>
     Private Shared Function VUBlocks(ByVal key As RSAParameters?, Optional ByVal certificates As Byte() = Nothing) As List(Of Byte())
-        Dim card As Byte() = Cat({1, &HD}, Text("DF000012345678", 16)), name As Byte() = Cat({2}, System.Text.Encoding.GetEncoding("iso-8859-2").GetBytes("Spedition Łódź".PadRight(35)))
+        Dim card As Byte() = Cat({1, &HD}, Text("DF000012345678", 16)), name As Byte() = CardBytes.Name("Spedition Łódź", 36, 2)
         Dim registration As Byte() = Cat({&HD, 1}, Text("B-AB 123", 13))
         Dim blocks As New List(Of Byte()) From {
             Block(1, Cat(Text("WDB9634031L123456", 17), registration, Time(3, 3), Time(1, 0), Time(3, 0), {1},
@@ -164,20 +164,12 @@ Public Class VehicleUnitTests
         Return value.ToByteArray.Concat(New Byte(length) {}).Take(length).Reverse.ToArray
     End Function
 
-    Private Shared Function Text(ByVal value As String, ByVal length As Integer) As Byte()
-        Return System.Text.Encoding.ASCII.GetBytes(value.PadRight(length))
-    End Function
-
     ''' <summary>
     ''' TimeReal of 2024-03-day at the hour; day 0 is the start of 1970.
     ''' </summary>
     Private Shared Function Time(ByVal day As Integer, ByVal hour As Integer) As Byte()
         If day = 0 Then Return New Byte(3) {}
         Return Number(CLng((New DateTime(2024, 3, day, hour, 0, 0) - New DateTime(1970, 1, 1)).TotalSeconds), 4)
-    End Function
-
-    Private Shared Function Cat(ByVal ParamArray parts As Byte()()) As Byte()
-        Return parts.SelectMany(Function(p) p).ToArray
     End Function
 
     Private Shared Function WriteFile(ByVal blocks As List(Of Byte())) As String

@@ -140,82 +140,88 @@ Public Class TachoChart
 	''' </summary>
 	Private Sub LoadData(ByVal Filename As String)
 		' Load chart    
-		Dim bitmapOriginal As New Bitmap(Filename)
+		Using bitmapOriginal As New Bitmap(Filename)
 
-		' Assume chart is round, if width and heigth of bitmap
-		' does not match width and height of tacho scanner film
-		' round film with complete 24h days.
-		Dim Width As Integer = bitmapOriginal.Width
-		Dim Height As Integer = bitmapOriginal.Height
+			' Assume chart is round, if width and heigth of bitmap
+			' does not match width and height of tacho scanner film
+			' round film with complete 24h days.
+			Dim Width As Integer = bitmapOriginal.Width
+			Dim Height As Integer = bitmapOriginal.Height
 
-		' Only a 1440x1180 scan is treated as a square chart sheet. Every other size is handled as
-		' round, including scans too small for the round crops below.
-		If Width = 1440 And Height = 1180 Then
-			' Square Chart sheets are not round
-			Round = False
+			' Only a 1440x1180 scan is treated as a square chart sheet. Every other size is handled as
+			' round, including scans too small for the round crops below.
+			If Width = 1440 And Height = 1180 Then
+				' Square Chart sheets are not round
+				Round = False
 
-			' Hide Round Features
-			Rotate90.Visible = False
-			Rotate270.Visible = False
-			ToolStripSeparator.Visible = False
-		Else
-			' Non-Square Chart sheets are round
-			Round = True
+				' Hide Round Features
+				Rotate90.Visible = False
+				Rotate270.Visible = False
+				ToolStripSeparator.Visible = False
+			Else
+				' Non-Square Chart sheets are round
+				Round = True
 
-			' Show Round Features
-			Rotate90.Visible = True
-			Rotate270.Visible = True
-			ToolStripSeparator.Visible = True
-		End If
+				' Show Round Features
+				Rotate90.Visible = True
+				Rotate270.Visible = True
+				ToolStripSeparator.Visible = True
+			End If
 
-		If Not Round Then
-			' The square layout is one 1440x1180 scan: a 1440x460 front strip on top, then two
-			' 720x720 blocks below it (460 + 720 = 1180). The left block is the centre field and
-			' the right block is the back.
-			bitmapFront = New Bitmap(1440, 460)
-			Dim grFront As Graphics = Graphics.FromImage(bitmapFront)
-			Dim rectFront As New Rectangle(0, 0, 1440, 460)
-			grFront.DrawImage(bitmapOriginal, rectFront, rectFront, GraphicsUnit.Pixel)
+			If Not Round Then
+				' The square layout is one 1440x1180 scan: a 1440x460 front strip on top, then two
+				' 720x720 blocks below it (460 + 720 = 1180). The left block is the centre field and
+				' the right block is the back.
+				bitmapFront = New Bitmap(1440, 460)
+				Dim grFront As Graphics = Graphics.FromImage(bitmapFront)
+				Dim rectFront As New Rectangle(0, 0, 1440, 460)
+				grFront.DrawImage(bitmapOriginal, rectFront, rectFront, GraphicsUnit.Pixel)
+				grFront.Dispose()
 
-			bitmapBack = New Bitmap(720, 720)
-			grFront = Graphics.FromImage(bitmapBack)
-			rectFront = New Rectangle(0, 0, 720, 720)
-			Dim originBack As New Rectangle(720, 460, 720, 720)
-			grFront.DrawImage(bitmapOriginal, rectFront, originBack, GraphicsUnit.Pixel)
+				bitmapBack = New Bitmap(720, 720)
+				grFront = Graphics.FromImage(bitmapBack)
+				rectFront = New Rectangle(0, 0, 720, 720)
+				Dim originBack As New Rectangle(720, 460, 720, 720)
+				grFront.DrawImage(bitmapOriginal, rectFront, originBack, GraphicsUnit.Pixel)
+				grFront.Dispose()
 
-			bitmapCentre = New Bitmap(720, 720)
-			grFront = Graphics.FromImage(bitmapCentre)
-			Dim originCentre As New Rectangle(0, 460, 720, 720)
-			grFront.DrawImage(bitmapOriginal, rectFront, originCentre, GraphicsUnit.Pixel)
-		Else
-			' The round layout takes the front disc as the top-left 1499x1499 area. The centre
-			' field is a 749 square starting at 374,374, so it sits in the middle of the disc. The
-			' back is the 749 square starting at 374,1509, below the disc.
-			bitmapFront = New Bitmap(1499, 1499)
-			Dim grFront As Graphics = Graphics.FromImage(bitmapFront)
-			Dim rectFront As New Rectangle(0, 0, 1499, 1499)
-			grFront.DrawImage(bitmapOriginal, rectFront, rectFront, GraphicsUnit.Pixel)
+				bitmapCentre = New Bitmap(720, 720)
+				grFront = Graphics.FromImage(bitmapCentre)
+				Dim originCentre As New Rectangle(0, 460, 720, 720)
+				grFront.DrawImage(bitmapOriginal, rectFront, originCentre, GraphicsUnit.Pixel)
+				grFront.Dispose()
+			Else
+				' The round layout takes the front disc as the top-left 1499x1499 area. The centre
+				' field is a 749 square starting at 374,374, so it sits in the middle of the disc. The
+				' back is the 749 square starting at 374,1509, below the disc.
+				bitmapFront = New Bitmap(1499, 1499)
+				Dim grFront As Graphics = Graphics.FromImage(bitmapFront)
+				Dim rectFront As New Rectangle(0, 0, 1499, 1499)
+				grFront.DrawImage(bitmapOriginal, rectFront, rectFront, GraphicsUnit.Pixel)
+				grFront.Dispose()
 
-			bitmapBack = New Bitmap(749, 749)
-			grFront = Graphics.FromImage(bitmapBack)
-			rectFront = New Rectangle(0, 0, 749, 749)
-			Dim originBack As New Rectangle(374, 1509, 749, 749)
-			grFront.DrawImage(bitmapOriginal, rectFront, originBack, GraphicsUnit.Pixel)
+				bitmapBack = New Bitmap(749, 749)
+				grFront = Graphics.FromImage(bitmapBack)
+				rectFront = New Rectangle(0, 0, 749, 749)
+				Dim originBack As New Rectangle(374, 1509, 749, 749)
+				grFront.DrawImage(bitmapOriginal, rectFront, originBack, GraphicsUnit.Pixel)
+				grFront.Dispose()
 
-			bitmapCentre = New Bitmap(749, 749)
-			grFront = Graphics.FromImage(bitmapCentre)
-			Dim originCentre As New Rectangle(374, 374, 749, 749)
-			grFront.DrawImage(bitmapOriginal, rectFront, originCentre, GraphicsUnit.Pixel)
-		End If
+				bitmapCentre = New Bitmap(749, 749)
+				grFront = Graphics.FromImage(bitmapCentre)
+				Dim originCentre As New Rectangle(374, 374, 749, 749)
+				grFront.DrawImage(bitmapOriginal, rectFront, originCentre, GraphicsUnit.Pixel)
+				grFront.Dispose()
+			End If
 
-		'Show Chart Sheets
-		picTrace.Image = bitmapFront
-		picBack.Image = bitmapBack
-		picCentrefield.Image = bitmapCentre
+			'Show Chart Sheets
+			picTrace.Image = bitmapFront
+			picBack.Image = bitmapBack
+			picCentrefield.Image = bitmapCentre
 
-		' The crops are separate bitmaps, so the scan can be released here. Save As and printing
-		' read the file again from disk.
-		bitmapOriginal.Dispose()
+			' The crops are separate bitmaps, so the scan is released here, also when a crop throws.
+			' Save As and printing read the file again from disk.
+		End Using
 	End Sub
 
 	Private Sub ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PreviewToolStripMenuItem.Click, CloseToolStripMenuItem.Click, SaveAsToolStripMenuItem.Click, PrintToolStripMenuItem.Click
@@ -269,7 +275,7 @@ Public Class TachoChart
     ''' <summary>
     ''' Always scales from the unscaled bitmaps, so changing zoom repeatedly does not lose quality.
     ''' Convert.ToInt32 rounds half to even: 1499 * 0.5 = 749.5 gives 750, and 749 * 0.1 = 74.9
-    ''' gives 75.
+    ''' gives 75. The zoomed copy that the new one replaces is disposed; the unscaled bitmap is kept.
     ''' </summary>
     Private Sub SetZoom(ByVal zoom As Decimal)
         Dim newBitMap As Bitmap = Nothing
@@ -284,6 +290,7 @@ Public Class TachoChart
                     Dim gr As Graphics = Graphics.FromImage(newBitMap)
                     Dim Rec As New Rectangle(0, 0, Width, Height)
                     gr.DrawImage(bitmapFront, Rec, 0, 0, 1499, 1499, GraphicsUnit.Pixel)
+                    gr.Dispose()
                 Else
                     Dim Height As Integer = Convert.ToInt32(460 * zoom)
                     Dim Width As Integer = Convert.ToInt32(1440 * zoom)
@@ -291,8 +298,10 @@ Public Class TachoChart
                     Dim gr As Graphics = Graphics.FromImage(newBitMap)
                     Dim Rec As New Rectangle(0, 0, Width, Height)
                     gr.DrawImage(bitmapFront, Rec, 0, 0, 1440, 460, GraphicsUnit.Pixel)
+                    gr.Dispose()
                 End If
 
+                If Me.picTrace.Image IsNot bitmapFront Then Me.picTrace.Image.Dispose()
                 Me.picTrace.Image = newBitMap
 
                 Me.zoomFront = zoom
@@ -305,6 +314,7 @@ Public Class TachoChart
                     Dim gr As Graphics = Graphics.FromImage(newBitMap)
                     Dim Rec As New Rectangle(0, 0, Width, Height)
                     gr.DrawImage(bitmapBack, Rec, 0, 0, 749, 749, GraphicsUnit.Pixel)
+                    gr.Dispose()
                 Else
                     Dim Height As Integer = Convert.ToInt32(720 * zoom)
                     Dim Width As Integer = Convert.ToInt32(720 * zoom)
@@ -312,7 +322,9 @@ Public Class TachoChart
                     Dim gr As Graphics = Graphics.FromImage(newBitMap)
                     Dim Rec As New Rectangle(0, 0, Width, Height)
                     gr.DrawImage(bitmapBack, Rec, 0, 0, 720, 720, GraphicsUnit.Pixel)
+                    gr.Dispose()
                 End If
+                If Me.picBack.Image IsNot bitmapBack Then Me.picBack.Image.Dispose()
                 Me.picBack.Image = newBitMap
 
                 Me.zoomBack = zoom
@@ -325,6 +337,7 @@ Public Class TachoChart
                     Dim gr As Graphics = Graphics.FromImage(newBitMap)
                     Dim Rec As New Rectangle(0, 0, Width, Height)
                     gr.DrawImage(bitmapCentre, Rec, 0, 0, 749, 749, GraphicsUnit.Pixel)
+                    gr.Dispose()
                 Else
                     Dim Height As Integer = Convert.ToInt32(720 * zoom)
                     Dim Width As Integer = Convert.ToInt32(720 * zoom)
@@ -332,8 +345,10 @@ Public Class TachoChart
                     Dim gr As Graphics = Graphics.FromImage(newBitMap)
                     Dim Rec As New Rectangle(0, 0, Width, Height)
                     gr.DrawImage(bitmapCentre, Rec, 0, 0, 720, 720, GraphicsUnit.Pixel)
+                    gr.Dispose()
                 End If
 
+                If Me.picCentrefield.Image IsNot bitmapCentre Then Me.picCentrefield.Image.Dispose()
                 Me.picCentrefield.Image = newBitMap
 
                 Me.zoomCentre = zoom
@@ -377,9 +392,11 @@ Public Class TachoChart
 				gr.RotateTransform(RotateFactor, MatrixOrder.Append)
 				gr.TranslateTransform(749, 749, MatrixOrder.Append)
 				gr.DrawImage(Bitmap, New Point(0, 0))
+				gr.Dispose()
 				' The rotated bitmap replaces the unscaled source. The current zoom is then
-				' applied again, so the view keeps its zoom level.
+				' applied again, so the view keeps its zoom level, and the old source is released.
 				SetZoom(zoomFront)
+				Bitmap.Dispose()
 
 			Case "TabBack"
 				Dim Bitmap As Bitmap = bitmapBack
@@ -393,7 +410,9 @@ Public Class TachoChart
 				gr.RotateTransform(RotateFactor, MatrixOrder.Append)
 				gr.TranslateTransform(OffsetRotationTranslateFactor, OffsetRotationTranslateFactor, MatrixOrder.Append)
 				gr.DrawImage(Bitmap, New Point(0, 0))
+				gr.Dispose()
 				SetZoom(zoomBack)
+				Bitmap.Dispose()
 
 			Case "TabCenter"
 				Dim Bitmap As Bitmap = bitmapCentre
@@ -405,7 +424,9 @@ Public Class TachoChart
 				gr.RotateTransform(RotateFactor, MatrixOrder.Append)
 				gr.TranslateTransform(OffsetRotationTranslateFactor, OffsetRotationTranslateFactor, MatrixOrder.Append)
 				gr.DrawImage(Bitmap, New Point(0, 0))
+				gr.Dispose()
 				SetZoom(zoomCentre)
+				Bitmap.Dispose()
 		End Select
 	End Sub
 
@@ -449,6 +470,7 @@ Public Class TachoChart
 		Dim originPrint As New RectangleF(0, 0, bitmapOriginal.Width, bitmapOriginal.Height)
 
 		gr.DrawImage(bitmapOriginal, rectPrint, originPrint, GraphicsUnit.Pixel)
+		bitmapOriginal.Dispose()
 	End Sub
 
 #End Region

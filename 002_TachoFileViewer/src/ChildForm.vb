@@ -225,8 +225,8 @@ Public Class ChildForm
 #Region "Event Handlers"
     Private Sub grdFileTable_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdFileTable.DoubleClick
 
-        ' An empty section shows a message instead of an empty hex window.
-        If ds.Tables("File_Contents").Rows(grdFileTable.CurrentRowIndex)("contents").Length > 0 Then
+        ' An empty section, or no row at all, shows a message instead of an empty hex window.
+        If grdFileTable.CurrentRowIndex >= 0 AndAlso ds.Tables("File_Contents").Rows(grdFileTable.CurrentRowIndex)("contents").Length > 0 Then
             '########### Display the contents in Hex if the user double clicks the contents column
             Dim hvForm As New HexDisplay
             ' The hex window becomes a sibling MDI child, so it stays open after this form closes.

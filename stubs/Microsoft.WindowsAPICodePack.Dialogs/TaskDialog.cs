@@ -13,7 +13,7 @@ namespace Microsoft.WindowsAPICodePack.Dialogs
 
     public enum TaskDialogResult { None = 0, Ok = 1, Cancel = 2 }
 
-    public class TaskDialog
+    public class TaskDialog : IDisposable
     {
         public static bool IsPlatformSupported => true;
 
@@ -53,5 +53,8 @@ namespace Microsoft.WindowsAPICodePack.Dialogs
                 return form.ShowDialog(owner) == DialogResult.OK ? TaskDialogResult.Ok : TaskDialogResult.Cancel;
             }
         }
+
+        // Show keeps no window once it returns, so there is nothing left to release.
+        public void Dispose() { }
     }
 }

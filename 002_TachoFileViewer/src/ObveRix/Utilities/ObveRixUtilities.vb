@@ -133,8 +133,9 @@ Namespace TachoFileViewer.ObveRix.Utilities
             ' The FontFamily constructor throws when the family is not installed, and that is the
             ' test.
             Try
-                Dim ff As New FontFamily(name)
-                Return True
+                Using ff As New FontFamily(name)
+                    Return True
+                End Using
             Catch
                 Return False
             End Try
@@ -197,24 +198,25 @@ Namespace TachoFileViewer.ObveRix.Utilities
 				' instruction and text joined on two lines.
 				If TaskDialog.IsPlatformSupported Then
 
-					Dim td As New TaskDialog
-					td.OwnerWindowHandle = owner.Handle
-					td.InstructionText = instruction
-					td.Text = text
-					td.Caption = caption
-					td.Cancelable = True
-					td.StandardButtons = TaskDialogStandardButtons.Ok Or TaskDialogStandardButtons.Cancel
-					td.Icon = TaskDialogStandardIcon.Warning
-					Dim td2 As TaskDialog = td
-					Dim result As TaskDialogResult = td2.Show
+					Using td As New TaskDialog
+						td.OwnerWindowHandle = owner.Handle
+						td.InstructionText = instruction
+						td.Text = text
+						td.Caption = caption
+						td.Cancelable = True
+						td.StandardButtons = TaskDialogStandardButtons.Ok Or TaskDialogStandardButtons.Cancel
+						td.Icon = TaskDialogStandardIcon.Warning
+						Dim td2 As TaskDialog = td
+						Dim result As TaskDialogResult = td2.Show
 
-					' Any result other than Ok maps to Cancel. This includes closing the dialog,
-					' which Cancelable allows.
-					If result <> TaskDialogResult.Ok Then
-						Return DialogResult.Cancel
-					Else
-						Return DialogResult.OK
-					End If
+						' Any result other than Ok maps to Cancel. This includes closing the dialog,
+						' which Cancelable allows.
+						If result <> TaskDialogResult.Ok Then
+							Return DialogResult.Cancel
+						Else
+							Return DialogResult.OK
+						End If
+					End Using
 
 				Else
 					Return MessageBox.Show(

@@ -41,10 +41,10 @@ namespace TachoFileViewer
                 // before lookup.
                 if (extensions.Contains(Path.GetExtension(targetPath).ToLower()))
                     result.Add(targetPath);
-                // Stops at ten matches; this break skips releasing the current shortcut.
+                System.Runtime.InteropServices.Marshal.FinalReleaseComObject(shortcut);
+                // Stops at ten matches, once the current shortcut is released.
                 if (result.Count == 10)
                     break;
-                System.Runtime.InteropServices.Marshal.FinalReleaseComObject(shortcut);
             }
             System.Runtime.InteropServices.Marshal.FinalReleaseComObject(shell);
             return result;

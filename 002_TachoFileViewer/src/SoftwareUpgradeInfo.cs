@@ -58,17 +58,16 @@ namespace TachoFileViewer
 
     #region Private methods
 
-    static bool isInEvent = false;
+    static int isInEvent = 0;
 
     static bool showUpdatesException = false;
 
     static private void CheckForUpdates(object stateInfo)
     {
       // Ticks keep arriving every second while the upgrade box is open. Returning here keeps a
-      // second box from opening.
-      if (isInEvent)
+      // second box from opening. Ticks run on thread-pool threads, so the flag is taken in one step.
+      if (Interlocked.Exchange(ref isInEvent, 1) == 1)
         return;
-      isInEvent = true;
       try
       {
         try
@@ -148,7 +147,7 @@ namespace TachoFileViewer
         // Both flags are cleared even on failure. The error display then covers a single tick, and
         // later ticks are not blocked forever.
         showUpdatesException = false;
-        isInEvent = false;
+        Interlocked.Exchange(ref isInEvent, 0);
       }
     }
 

@@ -55,6 +55,8 @@ namespace TachoFileViewer
                 // keep what they last showed.
                 if (value == null) return;
 
+                // The range is widened first, so that a new MinDate above the old MaxDate is valid.
+                monthCalendar.MaxDate = (DateTime)TimeReal.MaxValue;
                 if (value.Count == 0)
                 {
                     // With no recorded days the calendar range is pinned to today's UTC date, so
@@ -100,7 +102,7 @@ namespace TachoFileViewer
                     dataGridCalendar.CurrentCell = dataGridCalendar.Rows[dataGridCalendar.Rows.Count - 1].Cells["date"];
 
                 // G1 records have no GNSS accumulated-driving data, so that button is taken out
-                // and Specific Condition moves into its cell. The G2 setter never adds it back.
+                // and Specific Condition moves into its cell. The G2 setter adds it back.
                 TableLayoutPanelCellPosition position = tableLayoutPanelActivity.GetCellPosition(taskButtonGNSSAD);
                 tableLayoutPanelActivity.Controls.Remove(taskButtonGNSSAD);
                 tableLayoutPanelActivity.SetCellPosition(taskButtonSpecificCondition, position);
@@ -128,6 +130,7 @@ namespace TachoFileViewer
 
                 if (value == null) return;
 
+                monthCalendar.MaxDate = (DateTime)TimeReal.MaxValue;
 
                 if (value.Count == 0)
                 {
@@ -161,6 +164,14 @@ namespace TachoFileViewer
                 dataGridCalendar.ClearSelection();
                 if (dataGridCalendar.Rows.Count > 0)
                     dataGridCalendar.CurrentCell = dataGridCalendar.Rows[dataGridCalendar.Rows.Count - 1].Cells["date"];
+
+                // A G1 collection shown before took the GNSS button out; it goes back before Specific Condition.
+                if (!tableLayoutPanelActivity.Controls.Contains(taskButtonGNSSAD))
+                {
+                    TableLayoutPanelCellPosition position = tableLayoutPanelActivity.GetCellPosition(taskButtonSpecificCondition);
+                    tableLayoutPanelActivity.SetCellPosition(taskButtonSpecificCondition, new TableLayoutPanelCellPosition(position.Column + 1, position.Row));
+                    tableLayoutPanelActivity.Controls.Add(taskButtonGNSSAD, position.Column, position.Row);
+                }
 
                 activity_G2 = value;
                 selectActivityDate(monthCalendar.MaxDate);
@@ -307,7 +318,7 @@ namespace TachoFileViewer
                     {
                         // The query string is built from the coordinate object's own public
                         // properties.
-                        Process.Start("http:\\maps.tracking.example\\?" + GetQueryString(((TableItem)cellValue).RawValue));
+                        Process.Start("http://maps.tracking.example/?" + GetQueryString(((TableItem)cellValue).RawValue));
                     }
                 }
             }

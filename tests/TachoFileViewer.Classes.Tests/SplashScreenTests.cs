@@ -13,6 +13,8 @@ namespace TachoFileViewer.Classes.Tests
             {
                 var labels = splash.Controls.Find("applicationTitle", true).Concat(splash.Controls.Find("version", true));
                 Assert.Equal(new[] { "TachoFileViewer", "Version 1.0.0.0" }, labels.Select(label => label.Text));
+                // The title measures its text in its font, as it does to paint; a disposed font throws.
+                Assert.True(labels.First().PreferredSize.Width > 0);
             }
         }
 

@@ -206,8 +206,7 @@ Namespace TachoFileViewer.ObveRix.Utilities
 						td.Cancelable = True
 						td.StandardButtons = TaskDialogStandardButtons.Ok Or TaskDialogStandardButtons.Cancel
 						td.Icon = TaskDialogStandardIcon.Warning
-						Dim td2 As TaskDialog = td
-						Dim result As TaskDialogResult = td2.Show
+						Dim result As TaskDialogResult = td.Show
 
 						' Any result other than Ok maps to Cancel. This includes closing the dialog,
 						' which Cancelable allows.

@@ -106,22 +106,22 @@ Public Class ChildForm
         tabpage.UseVisualStyleBackColor = True
 
         '############ Create the data grid and bind to the specified table
-        Dim gridBankCardInfo As New DataGrid()
-        tabpage.Controls.Add(gridBankCardInfo)
-        gridBankCardInfo.Name = "grd" & TableName
-        gridBankCardInfo.CaptionText = Caption
-        gridBankCardInfo.ReadOnly = True
-        gridBankCardInfo.AllowSorting = False
-        gridBankCardInfo.Dock = DockStyle.Fill
+        Dim grid As New DataGrid()
+        tabpage.Controls.Add(grid)
+        grid.Name = "grd" & TableName
+        grid.CaptionText = Caption
+        grid.ReadOnly = True
+        grid.AllowSorting = False
+        grid.Dock = DockStyle.Fill
         ' The table named by TableName must already be in "ds". ResizeGridColumns reads it
         ' straight after binding.
-        gridBankCardInfo.SetDataBinding(ds, TableName)
+        grid.SetDataBinding(ds, TableName)
 
         '############ Adjust the grid columns to show everything.
-        ResizeGridColumns(gridBankCardInfo, TableName)
+        ResizeGridColumns(grid, TableName)
 
         '############ Adds the event handler to display the tooltips.
-        AddHandler gridBankCardInfo.MouseMove, AddressOf SetToolTip
+        AddHandler grid.MouseMove, AddressOf SetToolTip
 
     End Sub
 
@@ -144,7 +144,7 @@ Public Class ChildForm
         Dim RowCount As Integer = ds.Tables(TableName).Rows.Count
 
         Dim ColumnWidth As Single
-        Dim ColumnName As String
+        Dim ColumnType As String
 
         '############ Looping thru the Columns
         For intCol As Integer = 0 To ColCount - 1
@@ -155,9 +155,9 @@ Public Class ChildForm
             ColumnWidth = size.Width
 
             '############ Only size those columns that contain TableItems or Strings...
-            ColumnName = ds.Tables(TableName).Columns(intCol).DataType.Name
+            ColumnType = ds.Tables(TableName).Columns(intCol).DataType.Name
             ' Columns of any other type get width 0, which hides them.
-            If ColumnName = "String" Or ColumnName = "TableItem" Then
+            If ColumnType = "String" Or ColumnType = "TableItem" Then
 
                 '############ Don't need to check *every* row.  Just the first 20 should be sufficient.
                 Dim Value As String
@@ -165,7 +165,7 @@ Public Class ChildForm
                 ' the header width.
                 For intRow As Integer = 0 To Math.Min(RowCount - 1, 19)
 
-                    If ColumnName = "String" Then
+                    If ColumnType = "String" Then
                         Value = CStr(ds.Tables(TableName).Rows(intRow)(intCol))
                     Else
                         Value = CType(ds.Tables(TableName).Rows(intRow)(intCol), TableItem).Text

@@ -58,8 +58,8 @@ Public Class DriverCard
                 Me.AddDisplayTab("DC_IC", "IC")
             End If
 
-            'App ID - (Need to store n_cntloc since subparts use this)
-            Dim n_CntLoc As Integer = &H35D0
+            'App ID - (Need to store activityStructureLength since subparts use this)
+            Dim activityStructureLength As Integer = &H35D0
             keys(0) = "0501"
             keys(1) = "0"
             dRow = dtFileTable.Rows.Find(keys)
@@ -70,7 +70,7 @@ Public Class DriverCard
                 ' section 0504. If this section is missing, the fallback set above is used. The
                 ' value is read as text from row 4, column 1 and will throw if that text is not a
                 ' whole number.
-                n_CntLoc = CType(Me.ds.Tables("DC_Application_Identification").Rows(4).Item(1).Text, Integer)
+                activityStructureLength = CType(Me.ds.Tables("DC_Application_Identification").Rows(4).Item(1).Text, Integer)
             End If
 
             'Identification
@@ -124,12 +124,12 @@ Public Class DriverCard
             dRow = dtFileTable.Rows.Find(keys)
             If Not dRow Is Nothing Then
 
-                Dim ds_temp As Data.DataSet = BinaryFunctions.DC_Driver_Activity_Data(CType(dRow(4), Byte()), n_CntLoc)
-                ' Both tables are copied because a DataTable that already belongs to ds_temp
+                Dim dsDriverActivity As Data.DataSet = BinaryFunctions.DC_Driver_Activity_Data(CType(dRow(4), Byte()), activityStructureLength)
+                ' Both tables are copied because a DataTable that already belongs to dsDriverActivity
                 ' cannot also be added to this form's DataSet. Table 0 and table 1 must carry the
                 ' names that DriverActivityTab binds and filters by.
-                Me.ds.Tables.Add(ds_temp.Tables(0).Copy())
-                Me.ds.Tables.Add(ds_temp.Tables(1).Copy())
+                Me.ds.Tables.Add(dsDriverActivity.Tables(0).Copy())
+                Me.ds.Tables.Add(dsDriverActivity.Tables(1).Copy())
 
                 ' This call must come after both tables are added, because it binds to them by
                 ' name.

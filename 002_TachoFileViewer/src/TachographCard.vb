@@ -189,17 +189,17 @@ Public Class TachographCard
         End If
 
         ' Show Application Identification data
-        Dim tachoGen As Integer = 13776 ' default to 2nd generation
+        Dim activityStructureLength As Integer = 13776 ' used when section 0501 is missing
         pk(0) = "0501"
         pk(1) = "0"
         dr = FileTable.Rows.Find(pk)
         If Not dr Is Nothing Then
             ds.Tables.Add(BinaryFunctions.DC_DriverCard_Application_Identification(dr(4)))
             AddDisplayTab("DC_Application_Identification", "Application Identification")
-            ' The fifth row of the table holds the generation value, which is converted
+            ' The fifth row of the table holds activityStructureLength, which is converted
             ' implicitly. A non-numeric entry throws and is reported by LoadData. When section
             ' 0501 is absent the default 13776 stays.
-            tachoGen = ds.Tables("DC_Application_Identification").Rows(4)(1).Text
+            activityStructureLength = ds.Tables("DC_Application_Identification").Rows(4)(1).Text
             If Not CardCert Is Nothing Then
                 ' CardCert can exist without being decrypted. VerifySignature then leaves the
                 ' signature row unchanged.
@@ -273,7 +273,7 @@ Public Class TachographCard
         dr = FileTable.Rows.Find(pk)
         If Not dr Is Nothing Then
             Dim DriverActivityDS As DataSet
-            DriverActivityDS = BinaryFunctions.DC_Driver_Activity_Data(dr(4), tachoGen)
+            DriverActivityDS = BinaryFunctions.DC_Driver_Activity_Data(dr(4), activityStructureLength)
             ' Copies are added because a DataTable already in another DataSet cannot be added to
             ' ds.
             ds.Tables.Add(DriverActivityDS.Tables.Item(0).Copy)
@@ -356,16 +356,16 @@ Public Class TachographCard
         Dim pk(1) As String
         Dim dr As DataRow
 
-        'Get Card Gen firstly
-        Dim tachoGen As Integer = 13776 ' default to 2nd generation
+        'Get the activity structure length first
+        Dim activityStructureLength As Integer = 13776 ' used when section 0501 is missing
         pk(0) = "0501"
         pk(1) = "0"
         dr = FileTable.Rows.Find(pk)
         If Not dr Is Nothing Then
             ds.Tables.Add(BinaryFunctions.DC_WorkshopCard_Application_Identification(dr(4)))
             AddDisplayTab("DC_Application_Identification", "Application Identification")
-            ' Set Tacho Usage to generation 1 (943) or 2 (13776)
-            tachoGen = ds.Tables("DC_Application_Identification").Rows(4)(1).Text
+            ' The driver activity section is read with this length
+            activityStructureLength = ds.Tables("DC_Application_Identification").Rows(4)(1).Text
         End If
 
         ' Show Workshop Card Identification data
@@ -418,7 +418,7 @@ Public Class TachographCard
         pk(1) = "0"
         dr = FileTable.Rows.Find(pk)
         If Not dr Is Nothing Then
-            Dim DriverActivityDS As DataSet = BinaryFunctions.DC_Driver_Activity_Data(dr(4), tachoGen)
+            Dim DriverActivityDS As DataSet = BinaryFunctions.DC_Driver_Activity_Data(dr(4), activityStructureLength)
             ds.Tables.Add(DriverActivityDS.Tables.Item(0).Copy)
             ds.Tables.Add(DriverActivityDS.Tables.Item(1).Copy)
             Me.DriverActivityTab()

@@ -73,29 +73,29 @@ Public Class VehicleUnit
   ''' <param name="FileName">Name of DDD file to be loaded</param>
   ''' <remarks></remarks>
   Private Sub LoadData(FileName As String)
-    Dim ds_VU As DataTable
+    Dim fileTable As DataTable
     Dim dr As DataRow
     Dim i As Integer
     Dim dv As DataView
 
     Dim dr2 As DataRow
 
-    Dim ds4 As DataTable
-    Dim ds5 As DataTable
-    Dim ds6 As DataTable
-    Dim ds7 As DataTable
-    Dim sig As EncryptedCert = Nothing
-    Dim mstt As EncryptedCert = Nothing
-    Dim ecc As Certificate
-    Dim ecc2() As Byte
-    Dim VUKey() As Byte
-    Dim DayInfoBytesTR() As Byte
+    Dim cardIWData As DataTable
+    Dim activityDailyData As DataTable
+    Dim placeDailyWorkPeriodData As DataTable
+    Dim specificConditionData As DataTable
+    Dim vuCert As EncryptedCert = Nothing
+    Dim msCert As EncryptedCert = Nothing
+    Dim ecCert As Certificate
+    Dim decryptedMSCert() As Byte
+    Dim decryptedVUCert() As Byte
+    Dim signedData() As Byte
     Dim DisplaySignature As Boolean = False
 
     Try
-      ' ds_VU becomes the File_Contents table that FindValues and JoinBytes search.
-      ds_VU = ObveRix.Utilities.BinaryFunctions.VU_ReadFile(FileName)
-      ds.Tables.Add(ds_VU)
+      ' fileTable becomes the File_Contents table that FindValues and JoinBytes search.
+      fileTable = ObveRix.Utilities.BinaryFunctions.VU_ReadFile(FileName)
+      ds.Tables.Add(fileTable)
       grdFileTable.SetDataBinding(ds, "File_Contents")
       ResizeGridColumns(grdFileTable, "File_Contents")
 
@@ -104,51 +104,51 @@ Public Class VehicleUnit
       '
       dr = FindValues("7601", "MemberStateCertificate", "1")
       If dr IsNot Nothing Then
-        ecc = New Certificate(My.Resources.EC_PK)
-        mstt = New EncryptedCert(dr(5))
+        ecCert = New Certificate(My.Resources.EC_PK)
+        msCert = New EncryptedCert(dr(5))
 
-        If mstt.CertificateAuthorityRefToHex = ecc.IdentifierToHex() Then
+        If msCert.CertificateAuthorityRefToHex = ecCert.IdentifierToHex() Then
           'Attempt to decrypt the Member State Certificate
-          ecc2 = ecc.RSApublickey.perform(mstt.signToBa)
+          decryptedMSCert = ecCert.RSApublickey.perform(msCert.signToBa)
           ' The recovered block is accepted only if it starts with &H6A and ends with &HBC.
-          ' Otherwise mstt stays undecrypted and the signature checks below are skipped.
-          If ecc2(0) = &H6A And ecc2(ecc2.Length - 1) = &HBC Then
-            mstt.setCr(BinaryFunctions.SubByte(ecc2, 2, &H6A))
-            mstt.setHash(BinaryFunctions.SubByte(ecc2, 108, 20))
+          ' Otherwise msCert stays undecrypted and the signature checks below are skipped.
+          If decryptedMSCert(0) = &H6A And decryptedMSCert(decryptedMSCert.Length - 1) = &HBC Then
+            msCert.setCr(BinaryFunctions.SubByte(decryptedMSCert, 2, &H6A))
+            msCert.setHash(BinaryFunctions.SubByte(decryptedMSCert, 108, 20))
 
-            mstt.decryptCert()
+            msCert.decryptCert()
           End If
-        ElseIf Not mstt.IsTestCertificate Then
+        ElseIf Not msCert.IsTestCertificate Then
           MessageBox.Show("Error in Member state certificate.  Authority reference did not match EU certificate.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
       End If
 
-      ' This branch is also taken with mstt Nothing when the file has no member state certificate,
+      ' This branch is also taken with msCert Nothing when the file has no member state certificate,
       ' which leads to the "could not decrypt" message. The Else branch runs only for a test
       ' certificate. There dr is still the member state certificate row from the FindValues above,
       ' so nothing may reassign dr in between.
-      If mstt Is Nothing OrElse Not mstt.IsTestCertificate Then
+      If msCert Is Nothing OrElse Not msCert.IsTestCertificate Then
         '
         ' Process Vehicle Unit Certificate and Keys only if not a test certificate
         '
 
         'Attempt to Decrypt VU Signature
-        If mstt IsNot Nothing AndAlso mstt.Decrypted Then
+        If msCert IsNot Nothing AndAlso msCert.Decrypted Then
 
           dr = FindValues("7601", "VUCertificate", "1")
           If dr IsNot Nothing Then
-            sig = New EncryptedCert(dr(5))
+            vuCert = New EncryptedCert(dr(5))
 
             ' The VU certificate must name the member state certificate as its authority.
-            If sig.CertificateAuthorityRefToHex <> mstt.Certificate.IdentifierToHex() Then
+            If vuCert.CertificateAuthorityRefToHex <> msCert.Certificate.IdentifierToHex() Then
               MessageBox.Show("Error in VU certificate.  Authority reference did not match Member State certificate.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
               'Decrypt the VU Certificate
-              VUKey = mstt.Certificate.RSApublickey.perform(sig.signToBa)
-              If VUKey(0) = &H6A And VUKey(VUKey.Length - 1) = &HBC Then
-                sig.setCr(BinaryFunctions.SubByte(VUKey, 2, &H6A))
-                sig.setHash(BinaryFunctions.SubByte(VUKey, 108, 20))
-                sig.decryptCert()
+              decryptedVUCert = msCert.Certificate.RSApublickey.perform(vuCert.signToBa)
+              If decryptedVUCert(0) = &H6A And decryptedVUCert(decryptedVUCert.Length - 1) = &HBC Then
+                vuCert.setCr(BinaryFunctions.SubByte(decryptedVUCert, 2, &H6A))
+                vuCert.setHash(BinaryFunctions.SubByte(decryptedVUCert, 108, 20))
+                vuCert.decryptCert()
                 ' Set only after the whole chain has been checked, from the EC key to the member
                 ' state certificate to the VU certificate. Every signature step below is skipped
                 ' while it is False.
@@ -171,14 +171,14 @@ Public Class VehicleUnit
       '
       ' Process file 7601 - Vehicle Unit Identification
       '
-      DayInfoBytesTR = New Byte() {}
+      signedData = New Byte() {}
 
       dr = FindValues("7601", "VehicleIdentification", "1")
       If dr IsNot Nothing Then
         ds.Tables.Add(BinaryFunctions.VU_VehicleIdentification(dr(5)))
 
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+          Call AppendToTrepBa(signedData, dr(5))
         End If
 
         Call AddDisplayTab("VU_VehicleIdentification", "Vehicle Identification")
@@ -190,7 +190,7 @@ Public Class VehicleUnit
         ds.Tables.Add(BinaryFunctions.VU_CurrentDateTime(dr(5)))
 
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+          Call AppendToTrepBa(signedData, dr(5))
         End If
 
         Call AddDisplayTab("VU_CurrentDateTime", "Current DateTime")
@@ -202,7 +202,7 @@ Public Class VehicleUnit
         ds.Tables.Add(BinaryFunctions.VU_Downloadable_Period(dr(5)))
 
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+          Call AppendToTrepBa(signedData, dr(5))
         End If
 
         Call AddDisplayTab("VU_Downloadable_Period", "Downloadable Period")
@@ -213,7 +213,7 @@ Public Class VehicleUnit
         ds.Tables.Add(BinaryFunctions.VU_Inserted_Card_Type(dr(5)))
 
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+          Call AppendToTrepBa(signedData, dr(5))
         End If
 
         Call AddDisplayTab("VU_Inserted_Card_Type", "Inserted Card Type")
@@ -224,7 +224,7 @@ Public Class VehicleUnit
         ds.Tables.Add(BinaryFunctions.VU_Download_Activity_Data(dr(5)))
 
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+          Call AppendToTrepBa(signedData, dr(5))
         End If
 
         Call AddDisplayTab("VU_Download_Activity_Data", "Download Activity Data")
@@ -237,8 +237,8 @@ Public Class VehicleUnit
         If DisplaySignature Then
           ' A one-byte record count comes before the data in the signed bytes. A count above 255
           ' throws, and the outer Catch then stops the rest of the load.
-          Call AppendToTrepBa(DayInfoBytesTR, New Byte() {dr(3)})
-          Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+          Call AppendToTrepBa(signedData, New Byte() {dr(3)})
+          Call AppendToTrepBa(signedData, dr(5))
         End If
 
         Call AddDisplayTab("VU_Company_Locks_Data", "Company Locks Data")
@@ -249,22 +249,22 @@ Public Class VehicleUnit
         ds.Tables.Add(BinaryFunctions.VU_Control_Activity_Data(dr(5), dr(3)))
 
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, New Byte() {dr(3)})
-          Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+          Call AppendToTrepBa(signedData, New Byte() {dr(3)})
+          Call AppendToTrepBa(signedData, dr(5))
         End If
 
         Call AddDisplayTab("VU_Control_Activity_Data", "Control Activity Data")
       End If
 
       If DisplaySignature Then
-        Call VerifySignature(sig, "7601", DayInfoBytesTR)
+        Call VerifySignature(vuCert, "7601", signedData)
       End If
 
       '
       ' Process file 7602 - Vehicle Unit Data
       '
       dv = New DataView
-      dv.Table = ds_VU
+      dv.Table = fileTable
       ' The number of DayInformation occurrences sets the number of days.
       dv.RowFilter = "fileNo = '7602' and name = 'DayInformation'"
 
@@ -279,14 +279,14 @@ Public Class VehicleUnit
         ' Day records are numbered from 1 to dv.Count. Each day has its own Signature occurrence
         ' with the same number, so the buffer restarts for every day.
         For index As Integer = 1 To dv.Count
-          DayInfoBytesTR = New Byte() {}
+          signedData = New Byte() {}
 
           'Display digital signature for 7602
           If DisplaySignature Then
             ' The day's DayInformation bytes come first in the data signed for that day.
             dr2 = FindValues("7602", "DayInformation", index.ToString)
             If dr2 IsNot Nothing Then
-              Call AppendToTrepBa(DayInfoBytesTR, dr2(5))
+              Call AppendToTrepBa(signedData, dr2(5))
             End If
           End If
 
@@ -307,22 +307,22 @@ Public Class VehicleUnit
                 Dim TempArray() As Byte = BitConverter.GetBytes(NumPerDay)
                 Array.Reverse(TempArray)
 
-                Call AppendToTrepBa(DayInfoBytesTR, TempArray)
+                Call AppendToTrepBa(signedData, TempArray)
                 ' With a zero count only the count bytes are signed.
                 If CInt(dr(3)) > 0 Then
 
-                  Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+                  Call AppendToTrepBa(signedData, dr(5))
                 End If
               End If
 
               ' The first day's table is added as it is. Later days' rows are imported into it, so
               ' every day must decode to the same columns.
-              ds4 = BinaryFunctions.VU_Card_IW_Data(dr(5), dr(3), index)
+              cardIWData = BinaryFunctions.VU_Card_IW_Data(dr(5), dr(3), index)
               If ds.Tables.Contains("VU_Card_IW_Data") = False Then
-                ds.Tables.Add(ds4)
+                ds.Tables.Add(cardIWData)
               Else
-                For i = 0 To ds4.Rows.Count - 1
-                  ds.Tables("VU_Card_IW_Data").ImportRow(ds4.Rows(i))
+                For i = 0 To cardIWData.Rows.Count - 1
+                  ds.Tables("VU_Card_IW_Data").ImportRow(cardIWData.Rows(i))
                 Next
               End If
             End If
@@ -336,18 +336,18 @@ Public Class VehicleUnit
                 Dim TempArray() As Byte = BitConverter.GetBytes(NumPerDay)
                 Array.Reverse(TempArray)
 
-                Call AppendToTrepBa(DayInfoBytesTR, TempArray)
+                Call AppendToTrepBa(signedData, TempArray)
                 If NumPerDay > 0 Then
-                  Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+                  Call AppendToTrepBa(signedData, dr(5))
                 End If
               End If
 
-              ds5 = BinaryFunctions.VU_Activity_Daily_Data(dr(5), dr(3), index)
+              activityDailyData = BinaryFunctions.VU_Activity_Daily_Data(dr(5), dr(3), index)
               If ds.Tables.Contains("VU_Activity_Daily_Data") = False Then
-                ds.Tables.Add(ds5)
+                ds.Tables.Add(activityDailyData)
               Else
-                For i = 0 To ds5.Rows.Count - 1
-                  ds.Tables("VU_Activity_Daily_Data").ImportRow(ds5.Rows(i))
+                For i = 0 To activityDailyData.Rows.Count - 1
+                  ds.Tables("VU_Activity_Daily_Data").ImportRow(activityDailyData.Rows(i))
                 Next
               End If
             End If
@@ -359,18 +359,18 @@ Public Class VehicleUnit
 
                 ' Unlike the other day sections, this count is signed as a single byte. CByte
                 ' throws for counts above 255, and the per-day Catch reports it.
-                Call AppendToTrepBa(DayInfoBytesTR, New Byte() {CByte(CInt(dr(3)))})
+                Call AppendToTrepBa(signedData, New Byte() {CByte(CInt(dr(3)))})
                 If CInt(dr(3)) > 0 Then
-                  Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+                  Call AppendToTrepBa(signedData, dr(5))
                 End If
               End If
 
-              ds6 = BinaryFunctions.VU_Place_Daily_Work_Period_Data(dr(5), dr(3), index)
+              placeDailyWorkPeriodData = BinaryFunctions.VU_Place_Daily_Work_Period_Data(dr(5), dr(3), index)
               If ds.Tables.Contains("VU_Place_Daily_Work_Period_Data") = False Then
-                ds.Tables.Add(ds6)
+                ds.Tables.Add(placeDailyWorkPeriodData)
               Else
-                For i = 0 To ds6.Rows.Count - 1
-                  ds.Tables("VU_Place_Daily_Work_Period_Data").ImportRow(ds6.Rows(i))
+                For i = 0 To placeDailyWorkPeriodData.Rows.Count - 1
+                  ds.Tables("VU_Place_Daily_Work_Period_Data").ImportRow(placeDailyWorkPeriodData.Rows(i))
                 Next
               End If
             End If
@@ -384,23 +384,23 @@ Public Class VehicleUnit
                 Dim TempArray() As Byte = BitConverter.GetBytes(NumPerDay)
                 Array.Reverse(TempArray)
 
-                Call AppendToTrepBa(DayInfoBytesTR, TempArray)
+                Call AppendToTrepBa(signedData, TempArray)
                 If NumPerDay > 0 Then
-                  Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+                  Call AppendToTrepBa(signedData, dr(5))
                 End If
               End If
 
-              ds7 = BinaryFunctions.VU_Specific_Condition_Data(dr(5), dr(3), index)
+              specificConditionData = BinaryFunctions.VU_Specific_Condition_Data(dr(5), dr(3), index)
               If ds.Tables.Contains("VU_Specific_Condition_Data") = False Then
-                ds.Tables.Add(ds7)
+                ds.Tables.Add(specificConditionData)
               Else
-                For i = 0 To ds7.Rows.Count - 1
-                  ds.Tables("VU_Specific_Condition_Data").ImportRow(ds7.Rows(i))
+                For i = 0 To specificConditionData.Rows.Count - 1
+                  ds.Tables("VU_Specific_Condition_Data").ImportRow(specificConditionData.Rows(i))
                 Next
               End If
             End If
             If DisplaySignature Then
-              Call VerifySignature(sig, "7602", DayInfoBytesTR, index.ToString)
+              Call VerifySignature(vuCert, "7602", signedData, index.ToString)
             End If
           Catch ex As Exception
             Dim msg As String = String.Format(My.Resources.FileDisplayError, FileName)
@@ -420,16 +420,16 @@ Public Class VehicleUnit
       '
       ' Process file 7603 - Events and Faults Data
       '
-      DayInfoBytesTR = New Byte() {}
+      signedData = New Byte() {}
 
       dr = FindValues("7603", "VUFaultData", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
           ' The 7603 record counts are single bytes. Over-speeding control data has no count and
           ' is signed as it is.
-          Call AppendToTrepBa(DayInfoBytesTR, New Byte() {CByte(CInt(dr(3)))})
+          Call AppendToTrepBa(signedData, New Byte() {CByte(CInt(dr(3)))})
           If CInt(dr(3)) > 0 Then
-            Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+            Call AppendToTrepBa(signedData, dr(5))
           End If
         End If
 
@@ -440,9 +440,9 @@ Public Class VehicleUnit
       dr = FindValues("7603", "VUEventData", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, New Byte() {CByte(CInt(dr(3)))})
+          Call AppendToTrepBa(signedData, New Byte() {CByte(CInt(dr(3)))})
           If CInt(dr(3)) > 0 Then
-            Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+            Call AppendToTrepBa(signedData, dr(5))
           End If
         End If
 
@@ -453,7 +453,7 @@ Public Class VehicleUnit
       dr = FindValues("7603", "VUOverSpeedingControlData", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+          Call AppendToTrepBa(signedData, dr(5))
         End If
 
         ds.Tables.Add(BinaryFunctions.VU_Over_Speeding_Control_Data(dr(5)))
@@ -463,9 +463,9 @@ Public Class VehicleUnit
       dr = FindValues("7603", "VUOverSpeedingEventData", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, New Byte() {CByte(CInt(dr(3)))})
+          Call AppendToTrepBa(signedData, New Byte() {CByte(CInt(dr(3)))})
           If CInt(dr(3)) > 0 Then
-            Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+            Call AppendToTrepBa(signedData, dr(5))
           End If
         End If
 
@@ -476,9 +476,9 @@ Public Class VehicleUnit
       dr = FindValues("7603", "VUTimeAdjustmentData", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, New Byte() {CByte(CInt(dr(3)))})
+          Call AppendToTrepBa(signedData, New Byte() {CByte(CInt(dr(3)))})
           If CInt(dr(3)) > 0 Then
-            Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+            Call AppendToTrepBa(signedData, dr(5))
           End If
         End If
 
@@ -486,14 +486,14 @@ Public Class VehicleUnit
         Call AddDisplayTab("VU_Time_Adjustment_Data", "Time Adjustment Data")
       End If
       If DisplaySignature Then
-        Call VerifySignature(sig, "7603", DayInfoBytesTR)
+        Call VerifySignature(vuCert, "7603", signedData)
       End If
 
 
       '
       ' Process file 7604 - Detailed Speed Data
       '
-      DayInfoBytesTR = New Byte() {}
+      signedData = New Byte() {}
 
       dr = FindValues("7604", "VUDetailedSpeedData", "1")
       If dr IsNot Nothing Then
@@ -502,9 +502,9 @@ Public Class VehicleUnit
           Dim TempArray() As Byte = BitConverter.GetBytes(NumPerDay)
           Array.Reverse(TempArray)
 
-          Call AppendToTrepBa(DayInfoBytesTR, TempArray)
+          Call AppendToTrepBa(signedData, TempArray)
           If NumPerDay > 0 Then
-            Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+            Call AppendToTrepBa(signedData, dr(5))
           End If
         End If
 
@@ -513,19 +513,19 @@ Public Class VehicleUnit
 
         ' For 7604 verification runs only when the section exists.
         If DisplaySignature Then
-          Call VerifySignature(sig, "7604", DayInfoBytesTR)
+          Call VerifySignature(vuCert, "7604", signedData)
         End If
       End If
 
       '
       ' Process file 7605 - Technical Data
       '
-      DayInfoBytesTR = New Byte() {}
+      signedData = New Byte() {}
 
       dr = FindValues("7605", "VUIdentification", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+          Call AppendToTrepBa(signedData, dr(5))
         End If
 
         ds.Tables.Add(BinaryFunctions.VU_Identification(dr(5)))
@@ -535,7 +535,7 @@ Public Class VehicleUnit
       dr = FindValues("7605", "SensorPaired", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+          Call AppendToTrepBa(signedData, dr(5))
         End If
 
         ds.Tables.Add(BinaryFunctions.VU_Sensor_Paired(dr(5)))
@@ -545,9 +545,9 @@ Public Class VehicleUnit
       dr = FindValues("7605", "VUCalibrationData", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
-          Call AppendToTrepBa(DayInfoBytesTR, New Byte() {CByte(CInt(dr(3)))})
+          Call AppendToTrepBa(signedData, New Byte() {CByte(CInt(dr(3)))})
           If CInt(dr(3)) > 0 Then
-            Call AppendToTrepBa(DayInfoBytesTR, dr(5))
+            Call AppendToTrepBa(signedData, dr(5))
           End If
         End If
 
@@ -556,7 +556,7 @@ Public Class VehicleUnit
       End If
 
       If DisplaySignature Then
-        Call VerifySignature(sig, "7605", DayInfoBytesTR)
+        Call VerifySignature(vuCert, "7605", signedData)
       End If
 
       '

@@ -303,7 +303,7 @@ Public Class VehicleUnit
                 ' low byte first on little-endian machines, so the array is reversed: 3 gives
                 ' {&H03, &H00} and is signed as {&H00, &H03}. CShort throws for counts above
                 ' 32767.
-                Dim NumPerDay As Short = CShort(CInt(dr(3)))
+                Dim NumPerDay As Short = CShort(dr(3))
                 Dim TempArray() As Byte = BitConverter.GetBytes(NumPerDay)
                 Array.Reverse(TempArray)
 
@@ -332,7 +332,7 @@ Public Class VehicleUnit
             If dr IsNot Nothing Then
 
               If DisplaySignature Then
-                Dim NumPerDay As Short = CShort(CInt(dr(3)))
+                Dim NumPerDay As Short = CShort(dr(3))
                 Dim TempArray() As Byte = BitConverter.GetBytes(NumPerDay)
                 Array.Reverse(TempArray)
 
@@ -359,7 +359,7 @@ Public Class VehicleUnit
 
                 ' Unlike the other day sections, this count is signed as a single byte. CByte
                 ' throws for counts above 255, and the per-day Catch reports it.
-                Call AppendToTrepBa(signedData, New Byte() {CByte(CInt(dr(3)))})
+                Call AppendToTrepBa(signedData, New Byte() {CByte(dr(3))})
                 If CInt(dr(3)) > 0 Then
                   Call AppendToTrepBa(signedData, dr(5))
                 End If
@@ -380,7 +380,7 @@ Public Class VehicleUnit
             dr = FindValues("7602", "VUSpecificConditionData", index.ToString)
             If dr IsNot Nothing Then
               If DisplaySignature Then
-                Dim NumPerDay As Short = CShort(CInt(dr(3)))
+                Dim NumPerDay As Short = CShort(dr(3))
                 Dim TempArray() As Byte = BitConverter.GetBytes(NumPerDay)
                 Array.Reverse(TempArray)
 
@@ -427,7 +427,7 @@ Public Class VehicleUnit
         If DisplaySignature Then
           ' The 7603 record counts are single bytes. Over-speeding control data has no count and
           ' is signed as it is.
-          Call AppendToTrepBa(signedData, New Byte() {CByte(CInt(dr(3)))})
+          Call AppendToTrepBa(signedData, New Byte() {CByte(dr(3))})
           If CInt(dr(3)) > 0 Then
             Call AppendToTrepBa(signedData, dr(5))
           End If
@@ -440,7 +440,7 @@ Public Class VehicleUnit
       dr = FindValues("7603", "VUEventData", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
-          Call AppendToTrepBa(signedData, New Byte() {CByte(CInt(dr(3)))})
+          Call AppendToTrepBa(signedData, New Byte() {CByte(dr(3))})
           If CInt(dr(3)) > 0 Then
             Call AppendToTrepBa(signedData, dr(5))
           End If
@@ -463,7 +463,7 @@ Public Class VehicleUnit
       dr = FindValues("7603", "VUOverSpeedingEventData", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
-          Call AppendToTrepBa(signedData, New Byte() {CByte(CInt(dr(3)))})
+          Call AppendToTrepBa(signedData, New Byte() {CByte(dr(3))})
           If CInt(dr(3)) > 0 Then
             Call AppendToTrepBa(signedData, dr(5))
           End If
@@ -476,7 +476,7 @@ Public Class VehicleUnit
       dr = FindValues("7603", "VUTimeAdjustmentData", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
-          Call AppendToTrepBa(signedData, New Byte() {CByte(CInt(dr(3)))})
+          Call AppendToTrepBa(signedData, New Byte() {CByte(dr(3))})
           If CInt(dr(3)) > 0 Then
             Call AppendToTrepBa(signedData, dr(5))
           End If
@@ -498,7 +498,7 @@ Public Class VehicleUnit
       dr = FindValues("7604", "VUDetailedSpeedData", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
-          Dim NumPerDay As Short = CShort(CInt(dr(3)))
+          Dim NumPerDay As Short = CShort(dr(3))
           Dim TempArray() As Byte = BitConverter.GetBytes(NumPerDay)
           Array.Reverse(TempArray)
 
@@ -545,7 +545,7 @@ Public Class VehicleUnit
       dr = FindValues("7605", "VUCalibrationData", "1")
       If dr IsNot Nothing Then
         If DisplaySignature Then
-          Call AppendToTrepBa(signedData, New Byte() {CByte(CInt(dr(3)))})
+          Call AppendToTrepBa(signedData, New Byte() {CByte(dr(3))})
           If CInt(dr(3)) > 0 Then
             Call AppendToTrepBa(signedData, dr(5))
           End If

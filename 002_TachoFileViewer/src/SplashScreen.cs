@@ -15,10 +15,8 @@ namespace TachoFileViewer
 
       //Setup the splash text
       Font font = (Font)applicationTitle.Font.Clone();
-      {
-        FontHelper.UseStandardFont(Controls);
-        applicationTitle.Font = font;
-      }
+      FontHelper.UseStandardFont(Controls);
+      applicationTitle.Font = font;
       applicationTitle.Text = ApplicationInfo.Title;
       // version.Text holds a format string with placeholders {0} to {3} for major, minor, build
       // and revision.

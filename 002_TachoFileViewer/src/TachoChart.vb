@@ -173,45 +173,45 @@ Public Class TachoChart
 				' 720x720 blocks below it (460 + 720 = 1180). The left block is the centre field and
 				' the right block is the back.
 				bitmapFront = New Bitmap(1440, 460)
-				Dim grFront As Graphics = Graphics.FromImage(bitmapFront)
-				Dim rectFront As New Rectangle(0, 0, 1440, 460)
-				grFront.DrawImage(bitmapOriginal, rectFront, rectFront, GraphicsUnit.Pixel)
-				grFront.Dispose()
+				Dim gr As Graphics = Graphics.FromImage(bitmapFront)
+				Dim rect As New Rectangle(0, 0, 1440, 460)
+				gr.DrawImage(bitmapOriginal, rect, rect, GraphicsUnit.Pixel)
+				gr.Dispose()
 
 				bitmapBack = New Bitmap(720, 720)
-				grFront = Graphics.FromImage(bitmapBack)
-				rectFront = New Rectangle(0, 0, 720, 720)
+				gr = Graphics.FromImage(bitmapBack)
+				rect = New Rectangle(0, 0, 720, 720)
 				Dim originBack As New Rectangle(720, 460, 720, 720)
-				grFront.DrawImage(bitmapOriginal, rectFront, originBack, GraphicsUnit.Pixel)
-				grFront.Dispose()
+				gr.DrawImage(bitmapOriginal, rect, originBack, GraphicsUnit.Pixel)
+				gr.Dispose()
 
 				bitmapCentre = New Bitmap(720, 720)
-				grFront = Graphics.FromImage(bitmapCentre)
+				gr = Graphics.FromImage(bitmapCentre)
 				Dim originCentre As New Rectangle(0, 460, 720, 720)
-				grFront.DrawImage(bitmapOriginal, rectFront, originCentre, GraphicsUnit.Pixel)
-				grFront.Dispose()
+				gr.DrawImage(bitmapOriginal, rect, originCentre, GraphicsUnit.Pixel)
+				gr.Dispose()
 			Else
 				' The round layout takes the front disc as the top-left 1499x1499 area. The centre
 				' field is a 749 square starting at 374,374, so it sits in the middle of the disc. The
 				' back is the 749 square starting at 374,1509, below the disc.
 				bitmapFront = New Bitmap(1499, 1499)
-				Dim grFront As Graphics = Graphics.FromImage(bitmapFront)
-				Dim rectFront As New Rectangle(0, 0, 1499, 1499)
-				grFront.DrawImage(bitmapOriginal, rectFront, rectFront, GraphicsUnit.Pixel)
-				grFront.Dispose()
+				Dim gr As Graphics = Graphics.FromImage(bitmapFront)
+				Dim rect As New Rectangle(0, 0, 1499, 1499)
+				gr.DrawImage(bitmapOriginal, rect, rect, GraphicsUnit.Pixel)
+				gr.Dispose()
 
 				bitmapBack = New Bitmap(749, 749)
-				grFront = Graphics.FromImage(bitmapBack)
-				rectFront = New Rectangle(0, 0, 749, 749)
+				gr = Graphics.FromImage(bitmapBack)
+				rect = New Rectangle(0, 0, 749, 749)
 				Dim originBack As New Rectangle(374, 1509, 749, 749)
-				grFront.DrawImage(bitmapOriginal, rectFront, originBack, GraphicsUnit.Pixel)
-				grFront.Dispose()
+				gr.DrawImage(bitmapOriginal, rect, originBack, GraphicsUnit.Pixel)
+				gr.Dispose()
 
 				bitmapCentre = New Bitmap(749, 749)
-				grFront = Graphics.FromImage(bitmapCentre)
+				gr = Graphics.FromImage(bitmapCentre)
 				Dim originCentre As New Rectangle(374, 374, 749, 749)
-				grFront.DrawImage(bitmapOriginal, rectFront, originCentre, GraphicsUnit.Pixel)
-				grFront.Dispose()
+				gr.DrawImage(bitmapOriginal, rect, originCentre, GraphicsUnit.Pixel)
+				gr.Dispose()
 			End If
 
 			'Show Chart Sheets

@@ -117,7 +117,7 @@ Public Class TachographCard
         Dim MSCert As TachoFileViewer.EncryptedCert = Nothing
         Dim CardCert As TachoFileViewer.EncryptedCert = Nothing
 
-        Dim ECmscert As Certificate
+        Dim ECCert As Certificate
         'Find MS Certificate
         pk(0) = "C108"
         pk(1) = "0"
@@ -125,12 +125,12 @@ Public Class TachographCard
         If Not dr Is Nothing Then
             Dim ECpk As Byte() = My.Resources.EC_PK
             'Decrypt MS Cert
-            ECmscert = New Certificate(ECpk)
+            ECCert = New Certificate(ECpk)
             MSCert = New TachoFileViewer.EncryptedCert(dr.Item(4))
             ' The Member State certificate must name the resource key as its authority. A mismatch
             ' on a test certificate shows no error.
-            If MSCert.CertificateAuthorityRefToHex = ECmscert.IdentifierToHex Then
-                Dim DecryptedMSCert As Byte() = ECmscert.RSApublickey.perform(MSCert.signToBa)
+            If MSCert.CertificateAuthorityRefToHex = ECCert.IdentifierToHex Then
+                Dim DecryptedMSCert As Byte() = ECCert.RSApublickey.perform(MSCert.signToBa)
                 ' The recovered block is accepted only when its first byte is 106 and its last is
                 ' 188. Otherwise MSCert stays undecrypted and the message below is shown.
                 If DecryptedMSCert.GetValue(0) = 106 And DecryptedMSCert.GetValue(DecryptedMSCert.Length - 1) = 188 Then
